@@ -27,7 +27,7 @@ Public Class ATGM
 
     End Function
 
-    Private Shared Function EscapeLdapFilter(ByVal value As String) As String
+    Friend Shared Function EscapeLdapFilter(ByVal value As String) As String
         ' Escapes the characters that have a meaning inside an LDAP search filter
         If value Is Nothing Then Return value
         ' Backslash is escaped first so the backslashes added by later replacements are not

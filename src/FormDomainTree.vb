@@ -6,7 +6,7 @@ Public Class FormDomainTree
         AdTreeView1.LoadDirectoryObjectsAsync("LDAP://dc=corp,DC=example")
     End Sub
 
-    Private Sub AdTreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) 
+    Private Sub AdTreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles AdTreeView1.AfterSelect
         btnOK.Enabled = True
     End Sub
 

@@ -49,6 +49,7 @@ Public Class frmJRGWiz
     Private Sub tbJobCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbJobCode.TextChanged
         Dim strTemp As String = tbJobCode.Text
         tbJRGN.Text = tbSite.Text.ToUpper() & "-" & tbDept.Text.ToUpper() & "-JR-" & tbJobCode.Text.ToUpper()
+        pageGroupName.NextButtonEnabled = If(tbJobCode.Text = "", LogicNP.ShellObjects.AutoBoolean.[False], LogicNP.ShellObjects.AutoBoolean.[True])
     End Sub
 
     Private Sub pageGroupName_NextButtonClick(ByVal sender As Object, ByVal e As LogicNP.ShellObjects.WizardPageCancelEventArgs) Handles pageGroupName.NextButtonClick
