@@ -14,8 +14,13 @@ Public Class ListViewItemComparer
     End Sub
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-        Dim returnVal As Integer = String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
+        Dim returnVal As Integer = String.Compare(ColumnText(x), ColumnText(y))
         If order = SortOrder.Descending Then returnVal *= -1
         Return returnVal
+    End Function
+
+    ' A row that a search is still filling may not have the column yet; it sorts as empty.
+    Private Function ColumnText(ByVal row As ListViewItem) As String
+        Return If(col < row.SubItems.Count, row.SubItems(col).Text, "")
     End Function
 End Class

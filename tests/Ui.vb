@@ -1,0 +1,189 @@
+''' <summary>
+''' Test helpers: one UI thread for every form, a fresh sample directory in slapd for each test, the answers to the
+''' message boxes and dialogs that the program opens, and the events that a user's clicks raise.
+''' </summary>
+Module Ui
+    Private ReadOnly Work As New BlockingCollection(Of Action)
+    Private ReadOnly Answers As New Queue(Of DialogResult)
+    Private ReadOnly Root As String = FindRoot()
+    Private Ticker As Windows.Forms.Timer
+    Private OnDialog As Func(Of Form, Boolean)
+    Private Failure As Exception
+    Private SlapdPid As Integer
+    ''' <summary>Caption and text of each message box that was answered, in order.</summary>
+    Friend ReadOnly Seen As New List(Of String)
+
+    Sub New()
+        Dim uiThread As New Thread(Sub()
+                                       For Each job In Work.GetConsumingEnumerable()
+                                           job()
+                                       Next
+                                   End Sub) With {.IsBackground = True}
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.Start()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() StopSlapd()
+    End Sub
+
+    ''' <summary>The program's main window, as My.Forms gives it to the program.</summary>
+    Function Main() As ATGM
+        Return CType(Forms.GetType().GetProperty("ATGM").GetValue(Forms), ATGM)
+    End Function
+
+    ''' <summary>The program's My.Forms, which the compiler keeps from other assemblies.</summary>
+    Function Forms() As Object
+        Return GetType(ATGM).Assembly.GetType("Agregate_Team_Group_Memberships.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+    End Function
+
+    ''' <summary>Starts a fresh copy of the sample directory and runs the test's body on the UI thread.</summary>
+    Sub Run(ByVal body As Action)
+        StartSlapd()
+        Dim done As New ManualResetEventSlim()
+        Work.Add(Sub()
+                     Try
+                         Seen.Clear()
+                         Answers.Clear()
+                         OnDialog = Nothing
+                         Failure = Nothing
+                         If Ticker Is Nothing Then
+                             Ticker = New Windows.Forms.Timer With {.Interval = 100}
+                             AddHandler Ticker.Tick, AddressOf Answer
+                             Ticker.Start()
+                         End If
+                         body()
+                     Catch ex As Exception
+                         If Failure Is Nothing Then Failure = ex
+                     Finally
+                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                             If Not TypeOf f Is ATGM Then f.Close()
+                         Next
+                         done.Set()
+                     End Try
+                 End Sub)
+        If Not done.Wait(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("the UI thread did not finish the test")
+        If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
+    End Sub
+
+    ''' <summary>The answers, in order, to the next message boxes; any other box is answered OK.</summary>
+    Sub Reply(ByVal ParamArray results() As DialogResult)
+        For Each r In results
+            Answers.Enqueue(r)
+        Next
+    End Sub
+
+    ''' <summary>Works a modal dialog once it is shown: handler returns True when it is done with the dialog.</summary>
+    Sub WhenShown(ByVal handler As Func(Of Form, Boolean))
+        OnDialog = handler
+    End Sub
+
+    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                    Seen.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                    f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                ElseIf OnDialog IsNot Nothing AndAlso f.Visible AndAlso f.Modal Then
+                    Dim handler = OnDialog
+                    OnDialog = Nothing
+                    If Not handler(f) Then OnDialog = handler
+                End If
+            Next
+        Catch ex As Exception
+            If Failure Is Nothing Then Failure = ex
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                f.Close()
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>Raises a control's event as a user's action does, through its protected On... method.</summary>
+    Sub Raise(ByVal target As Object, ByVal onMethod As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(onMethod, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(target, New Object() {e})
+    End Sub
+
+    ''' <summary>A click on a menu item: its menu's ItemClicked, then its own Click.</summary>
+    Sub ClickMenu(ByVal item As ToolStripItem)
+        Raise(item.Owner, "OnItemClicked", New ToolStripItemClickedEventArgs(item))
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>Moves the pointer onto a list row and clicks it with onMethod ("OnClick" or "OnDoubleClick").</summary>
+    Sub ClickRow(ByVal item As ListViewItem, ByVal onMethod As String)
+        Dim list As ListView = item.ListView
+        list.SelectedItems.Clear()
+        item.Selected = True
+        Cursor.Position = list.PointToScreen(New Drawing.Point(item.Bounds.Left + 5, item.Bounds.Top + item.Bounds.Height \ 2))
+        Raise(list, onMethod, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Types a target group and presses Search.</summary>
+    Sub Search(ByVal group As String)
+        Main().Show()
+        Main().tbGroupName.Text = group
+        Main().btnSearch.PerformClick()
+    End Sub
+
+    Function Row(ByVal list As ListView, ByVal name As String) As ListViewItem
+        Return list.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = name)
+    End Function
+
+    Function Rows(ByVal list As ListView) As String()
+        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+    End Function
+
+    Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Single()
+    End Function
+
+    ''' <summary>The directory as slapd holds it: the values of attr on the entry whose cn is given, read directly.</summary>
+    Function Values(ByVal cn As String, ByVal attr As String) As String()
+        Dim conn As New LdapConnection()
+        Dim server() As String = Environment.GetEnvironmentVariable("LDAP_SERVER").Split(":"c)
+        conn.Connect(server(0), CInt(server(1)))
+        Try
+            Dim results = conn.Search("dc=corp,dc=example", LdapConnection.SCOPE_SUB, "(cn=" & cn & ")", New String() {attr}, False)
+            Dim entry As LdapEntry = results.next()
+            If attr.ToLower() = "dn" Then Return New String() {entry.DN.ToLower()}
+            Dim a = entry.getAttribute(attr)
+            Return If(a Is Nothing, New String() {}, a.StringValueArray.Select(Function(v) v.ToLower()).ToArray())
+        Finally
+            conn.Disconnect()
+        End Try
+    End Function
+
+    Function Dn(ByVal cn As String) As String
+        Return Values(cn, "dn")(0)
+    End Function
+
+    Private Sub StartSlapd()
+        StopSlapd()
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Dim start As New ProcessStartInfo("bash", """" & IO.Path.Combine(Root, "stubs", "slapd", "start-slapd.sh") & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(start)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New InvalidOperationException("slapd did not start")
+            SlapdPid = CInt(output.Trim())
+        End Using
+        Environment.SetEnvironmentVariable("LDAP_SERVER", "127.0.0.1:" & port)
+    End Sub
+
+    Private Sub StopSlapd()
+        If SlapdPid = 0 Then Return
+        Try
+            Process.GetProcessById(SlapdPid).Kill()
+        Catch ex As ArgumentException
+        End Try
+        SlapdPid = 0
+    End Sub
+
+    Private Function FindRoot() As String
+        Dim folder As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not IO.File.Exists(IO.Path.Combine(folder, "stubs", "slapd", "start-slapd.sh"))
+            folder = IO.Path.GetDirectoryName(folder.TrimEnd(IO.Path.DirectorySeparatorChar))
+        End While
+        Return folder
+    End Function
+End Module
