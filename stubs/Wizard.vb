@@ -76,8 +76,8 @@ Namespace LogicNP.ShellObjects
         Implements ISupportInitialize
 
         Private ReadOnly _header As New Panel With {.Dock = DockStyle.Top, .Height = 60, .BackColor = Color.White}
-        Private ReadOnly _caption As New Label With {.Location = New Point(12, 8), .AutoSize = True, .Font = New Font(SystemFonts.DefaultFont, FontStyle.Bold)}
-        Private ReadOnly _description As New Label With {.Location = New Point(24, 30), .AutoSize = True}
+        Private ReadOnly _caption As New Label With {.Location = New Point(12, 8), .AutoSize = True, .UseMnemonic = False, .Font = New Font(SystemFonts.DefaultFont, FontStyle.Bold)}
+        Private ReadOnly _description As New Label With {.Location = New Point(24, 30), .AutoSize = True, .UseMnemonic = False}
         Private ReadOnly _buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 50, .FlowDirection = FlowDirection.RightToLeft, .Padding = New Padding(8, 12, 8, 8)}
         Private ReadOnly _back As New Button With {.Text = "< Back"}
         Private ReadOnly _next As New Button With {.Text = "Next >"}

@@ -10,6 +10,7 @@ Module Ui
     Private OnDialog As Func(Of Form, Boolean)
     Private Failure As Exception
     Private SlapdPid As Integer
+    Private SlapdData As String
     ''' <summary>Caption and text of each message box that was answered, in order.</summary>
     Friend ReadOnly Seen As New List(Of String)
 
@@ -21,7 +22,6 @@ Module Ui
                                    End Sub) With {.IsBackground = True}
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.Start()
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() StopSlapd()
     End Sub
 
     ''' <summary>The program's main window, as My.Forms gives it to the program.</summary>
@@ -59,7 +59,9 @@ Module Ui
                          done.Set()
                      End Try
                  End Sub)
-        If Not done.Wait(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("the UI thread did not finish the test")
+        Dim finished As Boolean = done.Wait(TimeSpan.FromSeconds(120))
+        StopSlapd()
+        If Not finished Then Throw New TimeoutException("the UI thread did not finish the test")
         If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
     End Sub
 
@@ -160,7 +162,8 @@ Module Ui
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
         probe.Stop()
-        Dim start As New ProcessStartInfo("bash", """" & IO.Path.Combine(Root, "stubs", "slapd", "start-slapd.sh") & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        SlapdData = IO.Path.Combine(IO.Path.GetTempPath(), "atgm-tests-slapd-" & port)
+        Dim start As New ProcessStartInfo("bash", """" & IO.Path.Combine(Root, "stubs", "slapd", "start-slapd.sh") & """ " & port & " """ & SlapdData & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(start)
             Dim output As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
@@ -174,7 +177,8 @@ Module Ui
         If SlapdPid = 0 Then Return
         Try
             Process.GetProcessById(SlapdPid).Kill()
-        Catch ex As ArgumentException
+            IO.Directory.Delete(SlapdData, True)
+        Catch ex As Exception
         End Try
         SlapdPid = 0
     End Sub
