@@ -112,6 +112,8 @@ Public Class MainWindowTests
                    Assert.Equal({"VPN-USERS", "SHARED-DRIVE"}, Rows(Main().lvGroups).Take(2))
                    Raise(Main().lvGroups, "OnColumnClick", New ColumnClickEventArgs(2))
                    Assert.Equal({"SHARED-DRIVE", "VPN-USERS"}, Rows(Main().lvGroups).Skip(2))
+                   Search("IT-TEAM")
+                   Assert.Equal(3, Rows(Main().lvGroups).Length)
                End Sub)
     End Sub
 
