@@ -1,13 +1,6 @@
 ''' <summary>The jobs that change or show memberships: add, remove, nest the target group, and the windows that list them.</summary>
 Public Class MembershipTests
 
-    Private Shared Sub SelectRows(ByVal list As ListView, ByVal ParamArray names() As String)
-        list.SelectedItems.Clear()
-        For Each name In names
-            Row(list, name).Selected = True
-        Next
-    End Sub
-
     <Fact>
     Public Sub AddUsersToGroups_JoinsThemAndPassesOverOneThatIsThere()
         Ui.Run(Sub()

@@ -14,9 +14,7 @@ Public Class MoveAndJobRoleTests
     Public Sub MoveUser_MovesTheSelectedMembersToThePickedOU()
         Ui.Run(Sub()
                    Search("SALES-TEAM")
-                   Main().lvMembers.SelectedItems.Clear()
-                   Row(Main().lvMembers, "Ann Lee").Selected = True
-                   Row(Main().lvMembers, "Bob Stone").Selected = True
+                   SelectRows(Main().lvMembers, "Ann Lee", "Bob Stone")
                    Dim okWasEnabled As Boolean
                    WhenShown(Function(dialog)
                                  Dim tree = CType(dialog, FormDomainTree).AdTreeView1
@@ -47,8 +45,7 @@ Public Class MoveAndJobRoleTests
     Public Sub CreateJobRole_BuildsTheGroupAndPutsTheUserInIt()
         Ui.Run(Sub()
                    Search("SALES-TEAM")
-                   Main().lvMembers.SelectedItems.Clear()
-                   Row(Main().lvMembers, "Bob Stone").Selected = True
+                   SelectRows(Main().lvMembers, "Bob Stone")
                    ClickMenu(Main().CreateJobRoleToolStripMenuItem)
                    Dim wizard = OpenForm(Of frmJRGWiz)()
                    FindButton(wizard, "Next >").PerformClick()
@@ -72,8 +69,7 @@ Public Class MoveAndJobRoleTests
     Public Sub CreateJobRole_WithTwoMembersSelected_AsksForOne()
         Ui.Run(Sub()
                    Search("SALES-TEAM")
-                   Row(Main().lvMembers, "Ann Lee").Selected = True
-                   Row(Main().lvMembers, "Bob Stone").Selected = True
+                   SelectRows(Main().lvMembers, "Ann Lee", "Bob Stone")
                    ClickMenu(Main().CreateJobRoleToolStripMenuItem)
                    Assert.EndsWith("You must select one, and only one, User to perform this acction", Assert.Single(Seen))
                    Assert.Empty(Application.OpenForms.OfType(Of frmJRGWiz)())

@@ -26,7 +26,8 @@ Module Ui
 
     ''' <summary>The program's main window, as My.Forms gives it to the program.</summary>
     Function Main() As ATGM
-        Return CType(Forms.GetType().GetProperty("ATGM").GetValue(Forms), ATGM)
+        Dim defaults As Object = Forms()
+        Return CType(defaults.GetType().GetProperty("ATGM").GetValue(defaults), ATGM)
     End Function
 
     ''' <summary>The program's My.Forms, which the compiler keeps from other assemblies.</summary>
@@ -111,10 +112,17 @@ Module Ui
     ''' <summary>Moves the pointer onto a list row and clicks it with onMethod ("OnClick" or "OnDoubleClick").</summary>
     Sub ClickRow(ByVal item As ListViewItem, ByVal onMethod As String)
         Dim list As ListView = item.ListView
-        list.SelectedItems.Clear()
-        item.Selected = True
+        SelectRows(list, item.Text)
         Cursor.Position = list.PointToScreen(New Drawing.Point(item.Bounds.Left + 5, item.Bounds.Top + item.Bounds.Height \ 2))
         Raise(list, onMethod, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Selects just the named rows of a list.</summary>
+    Sub SelectRows(ByVal list As ListView, ByVal ParamArray names() As String)
+        list.SelectedItems.Clear()
+        For Each name In names
+            Row(list, name).Selected = True
+        Next
     End Sub
 
     ''' <summary>Types a target group and presses Search.</summary>
