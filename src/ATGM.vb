@@ -453,7 +453,7 @@ Public Class ATGM
     ''' "Built-In". Bit 31 marks a security group. 0 gives "" with no suffix, and 8 gives
     ''' "Universal/Distribution".
     ''' </summary>
-    Public Function GetGroupType(ByVal intType As Int16) As String
+    Public Function GetGroupType(ByVal intType As Int32) As String
         ' This function is used to determine the type
         'of group modeled per Microsoft's documented bitwise
         'flags for the property
