@@ -691,6 +691,7 @@ Public Class ATGM
     ''' membership throughout. deTargetGroup comes from the last search.
     ''' </summary>
     Private Sub AddToJobRoleGrpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddToJobRoleGrpToolStripMenuItem.Click
+        If lvGroups.SelectedItems.Count = 0 Then Exit Sub
         If lvGroups.SelectedItems(0).Text.ToUpper <> tbGroupName.Text.ToUpper Then
             For Each grp In lvGroups.SelectedItems
 
@@ -720,6 +721,7 @@ Public Class ATGM
     ''' SubItems(4) of a group row is the group DN.
     ''' </summary>
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
+        If lvGroups.SelectedItems.Count = 0 Then Exit Sub
         strName = lvGroups.SelectedItems(0).Text
         strUsersDN = lvGroups.SelectedItems(0).SubItems(4).Text
         newFormMembers.Add(New frmGroupMemberships)

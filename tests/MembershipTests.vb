@@ -54,6 +54,8 @@ Public Class MembershipTests
     Public Sub MakeTargetGroupAMemberOf_ItselfIsRefused()
         Ui.Run(Sub()
                    Search("SALES-TEAM")
+                   ' With no group selected, nothing happens.
+                   Main().AddToJobRoleGrpToolStripMenuItem.PerformClick()
                    SelectRows(Main().lvGroups, "SALES-TEAM")
                    Main().AddToJobRoleGrpToolStripMenuItem.PerformClick()
                    Assert.StartsWith("ATGM - Add group to Job Role Group: You can not add a Job Role to itself.", Assert.Single(Seen))
@@ -93,6 +95,8 @@ Public Class MembershipTests
         Ui.Run(Sub()
                    Reply(DialogResult.No, DialogResult.No)
                    Search("IT-TEAM")
+                   ' With no group selected, nothing happens.
+                   Main().ToolStripMenuItem1.PerformClick()
                    SelectRows(Main().lvGroups, "IT-TEAM")
                    Main().ToolStripMenuItem1.PerformClick()
                    Dim window = OpenForm(Of frmGroupMemberships)()
