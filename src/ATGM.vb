@@ -605,9 +605,7 @@ Public Class ATGM
             For Each GRow In lvGroups.SelectedItems
                 For Each MRow In lvMembers.SelectedItems
                     Using newDirectoryPath As DirectoryEntry = GetDEnt(MRow.SubItems(4).Text)
-                        Call AddUserToGroup(newDirectoryPath, GRow.SubItems(0).Text, "Add")
-                        ' The count is raised whatever AddUserToGroup returned.
-                        GRow.SubItems(2).Text += 1
+                        If AddUserToGroup(newDirectoryPath, GRow.SubItems(0).Text, "Add") Then GRow.SubItems(2).Text += 1
 
                     End Using
                 Next
@@ -617,8 +615,7 @@ Public Class ATGM
             For Each GRow In lvGroups.SelectedItems
                 For Each MRow In lvMembers.SelectedItems
                     Using newDirectoryPath As DirectoryEntry = GetDEnt(MRow.SubItems(4).Text)
-                        Call AddUserToGroup(newDirectoryPath, GRow.SubItems(0).Text, "Remove")
-                        GRow.SubItems(2).Text -= 1
+                        If AddUserToGroup(newDirectoryPath, GRow.SubItems(0).Text, "Remove") Then GRow.SubItems(2).Text -= 1
                     End Using
                 Next
 

@@ -11,7 +11,7 @@ Public Class MembershipTests
                    Assert.Empty(Seen)
                    Assert.Contains(Dn("Ann Lee"), Values("VPN-USERS", "member"))
                    Assert.Equal(4, Values("VPN-USERS", "member").Length)
-                   Assert.Equal("3", Row(Main().lvGroups, "VPN-USERS").SubItems(2).Text)
+                   Assert.Equal("2", Row(Main().lvGroups, "VPN-USERS").SubItems(2).Text)
                End Sub)
     End Sub
 
@@ -24,7 +24,7 @@ Public Class MembershipTests
                    ClickMenu(Main().TestToolStripMenuItem)
                    Assert.Empty(Seen)
                    Assert.Equal({Dn("Bob Stone")}, Values("SHARED-DRIVE", "member"))
-                   Assert.Equal("0", Row(Main().lvGroups, "SHARED-DRIVE").SubItems(2).Text)
+                   Assert.Equal("1", Row(Main().lvGroups, "SHARED-DRIVE").SubItems(2).Text)
                End Sub)
     End Sub
 
