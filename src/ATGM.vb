@@ -190,8 +190,7 @@ Public Class ATGM
                             Dim LvGrp As ListViewItem = lvGroups.Items.Add(strGroupName)
 
                             ' Checks whether the target group itself is a direct member of this
-                            ' group. The check returns True on any lookup failure, which also
-                            ' brings up this prompt.
+                            ' group.
                             If Check_If_Member_Of_AD_Group(tbGroupName.Text, strGroupName) Then
 
                                 ' Users are members of this group both directly and through the target group
@@ -342,9 +341,9 @@ Public Class ATGM
     End Function
 
     ''' <summary>
-    ''' anr is ambiguous name resolution and may match several objects; FindOne uses the first. Only
+    ''' The object is found by its exact cn; FindOne uses the first of any that share it. Only
     ''' direct memberOf entries are compared, by cn and ignoring case. Any error, including no
-    ''' match, returns True.
+    ''' match, returns False.
     ''' </summary>
     Public Function Check_If_Member_Of_AD_Group(ByVal username As String, ByVal grouptoCheck As String) As Boolean
 
@@ -371,7 +370,7 @@ Public Class ATGM
             End Using
             Return False
         Catch ex As Exception
-            Return True
+            Return False
         End Try
 
     End Function
@@ -738,8 +737,7 @@ Public Class ATGM
 
     ''' <summary>
     ''' Clears all highlighting, then bolds and colours every group the clicked member belongs to
-    ''' directly, with one directory query per group. Because lookup failures return True, groups
-    ''' whose check failed are highlighted too.
+    ''' directly, with one directory query per group.
     ''' </summary>
     Private Sub lvMembers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvMembers.Click
 

@@ -252,18 +252,14 @@ Namespace System.DirectoryServices
             Me.SearchRoot = searchRoot
         End Sub
 
-        ''' <summary>The entries of the subtree under SearchRoot that match Filter, in sort order. AD's anr=X becomes
-        ''' a prefix match on the names that AD resolves.</summary>
+        ''' <summary>The entries of the subtree under SearchRoot that match Filter, in sort order.</summary>
         Public Function FindAll() As SearchResultCollection
-            Dim ldapFilter As String = Filter.Trim()
-            If Not ldapFilter.StartsWith("(") Then ldapFilter = "(" & ldapFilter & ")"
-            ldapFilter = Regex.Replace(ldapFilter, "\(anr=([^)]*)\)", "(|(cn=$1*)(sAMAccountName=$1*)(givenName=$1*)(sn=$1*)(displayName=$1*))", RegexOptions.IgnoreCase)
             Dim attrs As New List(Of String) From {"*", "memberOf"}
             If PropertiesToLoad.Count > 0 Then
                 attrs = PropertiesToLoad.Cast(Of String)().ToList()
                 If Sort.PropertyName IsNot Nothing Then attrs.Add(Sort.PropertyName)
             End If
-            Dim found As IEnumerable(Of LdapEntry) = Search(If(SearchRoot Is Nothing, NamingContext(), SearchRoot.Dn), LdapConnection.SCOPE_SUB, ldapFilter, attrs.ToArray())
+            Dim found As IEnumerable(Of LdapEntry) = Search(If(SearchRoot Is Nothing, NamingContext(), SearchRoot.Dn), LdapConnection.SCOPE_SUB, Filter, attrs.ToArray())
             If Sort.PropertyName IsNot Nothing Then
                 Dim key = Function(e As LdapEntry) If(e.getAttribute(Sort.PropertyName)?.StringValue, "")
                 found = If(Sort.Direction = SortDirection.Descending, found.OrderByDescending(key, StringComparer.OrdinalIgnoreCase), found.OrderBy(key, StringComparer.OrdinalIgnoreCase))

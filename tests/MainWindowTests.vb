@@ -85,12 +85,27 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub NestingPrompt_NotForAGroupWhoseNameOnlyBeginsTheTarget()
+        Ui.Run(Sub()
+                   ' IT-TEAM, not IT, is nested in IT-ADMINS.
+                   AddGroup("IT", "OU=Groups,OU=Users & Groups,OU=IT,DC=corp,DC=example", Dn("Eve Park"))
+                   Search("IT")
+                   Assert.Contains("IT-ADMINS", Rows(Main().lvGroups))
+                   Assert.Empty(Seen)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClickingAMember_HighlightsItsGroups()
         Ui.Run(Sub()
                    Search("SALES-TEAM")
                    ClickRow(Row(Main().lvMembers, "Carla Diaz"), "OnClick")
                    Dim highlighted = Main().lvGroups.Items.Cast(Of ListViewItem)().Where(Function(i) i.Font.Bold AndAlso i.ForeColor = Drawing.Color.Blue)
                    Assert.Equal({"CRM-USERS", "SALES-TEAM", "VPN-USERS"}, highlighted.Select(Function(i) i.Text))
+                   ' A member that the directory no longer holds belongs to none of the groups.
+                   Delete("Carla Diaz")
+                   ClickRow(Row(Main().lvMembers, "Carla Diaz"), "OnClick")
+                   Assert.DoesNotContain(Main().lvGroups.Items.Cast(Of ListViewItem)(), Function(i) i.Font.Bold)
                End Sub)
     End Sub
 

@@ -146,9 +146,7 @@ Module Ui
 
     ''' <summary>The directory as slapd holds it: the values of attr on the entry whose cn is given, read directly.</summary>
     Function Values(ByVal cn As String, ByVal attr As String) As String()
-        Dim conn As New LdapConnection()
-        Dim server() As String = Environment.GetEnvironmentVariable("LDAP_SERVER").Split(":"c)
-        conn.Connect(server(0), CInt(server(1)))
+        Dim conn As LdapConnection = Connect()
         Try
             Dim results = conn.Search("dc=corp,dc=example", LdapConnection.SCOPE_SUB, "(cn=" & cn & ")", New String() {attr}, False)
             Dim entry As LdapEntry = results.next()
@@ -162,6 +160,32 @@ Module Ui
 
     Function Dn(ByVal cn As String) As String
         Return Values(cn, "dn")(0)
+    End Function
+
+    ''' <summary>Deletes the entry whose cn is given, as another administrator may while the program lists it.</summary>
+    Sub Delete(ByVal cn As String)
+        Dim target As String = Dn(cn)
+        Dim conn As LdapConnection = Connect()
+        conn.Delete(target)
+        conn.Disconnect()
+    End Sub
+
+    ''' <summary>Adds a group with one member under the given OU, as another administrator may.</summary>
+    Sub AddGroup(ByVal cn As String, ByVal ou As String, ByVal member As String)
+        Dim attrs As New LdapAttributeSet()
+        attrs.Add(New LdapAttribute("objectClass", "group"))
+        attrs.Add(New LdapAttribute("cn", cn))
+        attrs.Add(New LdapAttribute("member", member))
+        Dim conn As LdapConnection = Connect()
+        conn.Add(New LdapEntry("CN=" & cn & "," & ou, attrs))
+        conn.Disconnect()
+    End Sub
+
+    Private Function Connect() As LdapConnection
+        Dim conn As New LdapConnection()
+        Dim server() As String = Environment.GetEnvironmentVariable("LDAP_SERVER").Split(":"c)
+        conn.Connect(server(0), CInt(server(1)))
+        Return conn
     End Function
 
     Private Sub StartSlapd()
