@@ -163,6 +163,7 @@ Public Class ATGM
                         Dim NewStr As String = strGroup.Substring(idxStart + 1, idxEnd - idxStart - 1)
                         deGroup = GetDEnt(strGroup)
                         Dim itemDescription = GetADProperty(deGroup, "description")
+                        deGroup.Dispose()
                         Dim itemDN As String = strGroup
                         strGroupName = NewStr
                         strGroupDN = itemDN
@@ -212,10 +213,10 @@ Public Class ATGM
                                         For Each row2 As Object In lvMembers.Items
                                             deAdMembers = GetDEnt(lvMembers.Items(mMembers).SubItems(4).Text)
                                             AddUserToGroup(deAdMembers, strGroupName, "Remove")
+                                            deAdMembers.Dispose()
                                             mMembers += 1
 
                                         Next
-                                        deAdMembers.Dispose()
 
                                     Case vbNo 'remove the target group from the selected group
 
@@ -246,10 +247,10 @@ Public Class ATGM
                                                         For Each row2 As Object In lvMembers.Items
                                                             deAdMembers = GetDEnt(lvMembers.Items(mMembers).SubItems(4).Text)
                                                             AddUserToGroup(deAdMembers, strGroupName, "Add")
+                                                            deAdMembers.Dispose()
                                                             mMembers += 1
 
                                                         Next
-                                                        deAdMembers.Dispose()
 
                                                     End Using
                                                 End Using
@@ -282,7 +283,6 @@ Public Class ATGM
                     Next
 
                     gIndex += 1
-                    deGroup.Dispose()
 
                 End Using
             End Using
@@ -351,9 +351,8 @@ Public Class ATGM
 
             Dim cPath As String = "LDAP://" & strDomain
             grouptoCheck = grouptoCheck.ToLower
-            Dim de As New DirectoryEntry(cPath)
-            Using ds As New DirectorySearcher(de)
-                ds.Filter = "anr=" & EscapeLdapFilter(username)
+            Using de As New DirectoryEntry(cPath), ds As New DirectorySearcher(de)
+                ds.Filter = "(cn=" & EscapeLdapFilter(username) & ")"
                 ds.PropertiesToLoad.Add("MemberOf")
                 Dim result As SearchResult = ds.FindOne
                 For gplace = result.Properties("memberOf").Count - 1 To 0 Step -1

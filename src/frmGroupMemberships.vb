@@ -46,10 +46,10 @@ Public Class frmGroupMemberships
                         ' one directory lookup per group.
                         objDirEntGroup = ATGM.GetDEnt(strGroupPathAndcn)
                         strDescription = ATGM.GetADProperty(objDirEntGroup, "description")
+                        objDirEntGroup.Dispose()
                         Dim item As ListViewItem = lvGroupMemberships.Items.Add(d0)
                         item.SubItems.Add(strDescription)
                     Next
-                    objDirEntGroup.Dispose()
                 Catch ex As Exception
                     ' FindOne returns Nothing when nothing matches, and reading Properties then
                     ' raises this exception, so it is reported as having no groups.
