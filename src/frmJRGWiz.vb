@@ -67,14 +67,22 @@ Public Class frmJRGWiz
         ' The group goes under the "/OU=Job Roles,OU=Groups" path. If strUsersParent has no
         ' "/OU=Users", it is created in the user's own parent.
         Using Directory As New DirectoryEntry(strOU)
-            Dim Group As DirectoryEntry
-            Group = Directory.Children.Add("CN=" & tbJRGN.Text, "Group")
-            Group.Properties("sAMAccountName").Value = tbJRGN.Text
-            Group.Properties("description").Value = tbUsersTeam.Text
-            Group.Properties("info").Value = tbUsersDepartment.Text
-            Group.Properties("groupType").Value = ActiveDs.ADS_GROUP_TYPE_ENUM.ADS_GROUP_TYPE_UNIVERSAL_GROUP Or ActiveDs.ADS_GROUP_TYPE_ENUM.ADS_GROUP_TYPE_SECURITY_ENABLED
-            ' The group must be committed here before its path is bound to newgroup below.
-            Group.CommitChanges()
+            Using Group As DirectoryEntry = Directory.Children.Add("CN=" & tbJRGN.Text, "Group")
+                Group.Properties("sAMAccountName").Value = tbJRGN.Text
+                Group.Properties("description").Value = tbUsersTeam.Text
+                Group.Properties("info").Value = tbUsersDepartment.Text
+                Group.Properties("groupType").Value = ActiveDs.ADS_GROUP_TYPE_ENUM.ADS_GROUP_TYPE_UNIVERSAL_GROUP Or ActiveDs.ADS_GROUP_TYPE_ENUM.ADS_GROUP_TYPE_SECURITY_ENABLED
+                ' The group must be committed here before its path is bound to newgroup below.
+                Try
+                    Group.CommitChanges()
+                Catch ex As Exception
+                    ' Such as a job role of this name that exists already: nothing has changed, and
+                    ' the wizard stays open on this page.
+                    MessageBox.Show(ex.Message, "Job Role Group not created", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    e.Cancel = True
+                    Return
+                End Try
+            End Using
             'At this point the group has been created, we now need to populate the group memebrship information
             'Steps:
             'Populate Group object (this is the parent group)
@@ -86,7 +94,7 @@ Public Class frmJRGWiz
                 Using deUser As New DirectoryEntry(strUserDN)
                     ' Declares
                     Dim intNoOfGroups As Integer
-                    Dim Res As SearchResult
+                    Dim Res As SearchResult = Nothing
                     Dim strString As String
                     Dim k As Integer
                     Dim strNewString As String
@@ -139,18 +147,18 @@ Public Class frmJRGWiz
                                 ATGM.AddUserToGroup(deUser, strNewString, "Remove")
                             Next
                         End Using
+                        MsgBox("Operation appears to have completed successfully")
                     Catch ex As Exception
 
-                        If ex.GetType Is GetType(System.NullReferenceException) Then
+                        If ex.GetType Is GetType(System.NullReferenceException) AndAlso Res Is Nothing Then
                             MessageBox.Show(ATGM.strName & " isn't a member of any groups at this time.", "No groups listed", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
-                            MessageBox.Show(ex.Message.ToString(), "No group Memberships.", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(ex.Message.ToString(), "No group Memberships.", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
                     End Try
 
-                    ' This message is also shown after an exception was caught above.
-                    MsgBox("Operation appears to have completed successfully")
                     '---  add the user to the newly created group.
+                    ' After an error too: the groups moved so far now reach the user only through it.
 
                     ATGM.AddUserToGroup(deUser, tbJRGN.Text, "add")
                 End Using

@@ -10,6 +10,14 @@ Public Class MoveAndJobRoleTests
         Return Nothing
     End Function
 
+    ''' <summary>Searches SALES-TEAM and opens the Create Job Role wizard for Bob Stone.</summary>
+    Private Shared Function OpenWizardForBob() As frmJRGWiz
+        Search("SALES-TEAM")
+        SelectRows(Main().lvMembers, "Bob Stone")
+        ClickMenu(Main().CreateJobRoleToolStripMenuItem)
+        Return OpenForm(Of frmJRGWiz)()
+    End Function
+
     <Fact>
     Public Sub MoveUser_MovesTheSelectedMembersToThePickedOU()
         Ui.Run(Sub()
@@ -44,10 +52,7 @@ Public Class MoveAndJobRoleTests
     <Fact>
     Public Sub CreateJobRole_BuildsTheGroupAndPutsTheUserInIt()
         Ui.Run(Sub()
-                   Search("SALES-TEAM")
-                   SelectRows(Main().lvMembers, "Bob Stone")
-                   ClickMenu(Main().CreateJobRoleToolStripMenuItem)
-                   Dim wizard = OpenForm(Of frmJRGWiz)()
+                   Dim wizard = OpenWizardForBob()
                    FindButton(wizard, "Next >").PerformClick()
                    Assert.Equal("SALES", wizard.tbDept.Text)
                    Assert.False(FindButton(wizard, "Next >").Enabled)
@@ -62,6 +67,31 @@ Public Class MoveAndJobRoleTests
                    Assert.Equal({"hart-sales-jr-qa", "sales representative", "sales"}, {"sAMAccountName", "description", "info"}.Select(Function(a) Values("HART-SALES-JR-QA", a).Single()))
                    Assert.Equal({Dn("CRM-USERS"), Dn("SALES-TEAM"), Dn("SHARED-DRIVE")}, Values("HART-SALES-JR-QA", "memberOf").OrderBy(Function(g) g))
                    Assert.Equal({Dn("HART-SALES-JR-QA")}, Values("Bob Stone", "memberOf"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CreateJobRole_FinishReportsAFailureAsOne()
+        Ui.Run(Sub()
+                   Dim wizard = OpenWizardForBob()
+                   FindButton(wizard, "Next >").PerformClick()
+                   wizard.tbJobCode.Text = "dst"
+                   FindButton(wizard, "Next >").PerformClick()
+                   ' Dan's job role has this name already: nothing changes and the wizard stays open.
+                   FindButton(wizard, "Finish").PerformClick()
+                   Assert.StartsWith("Job Role Group not created: ", Assert.Single(Seen))
+                   Assert.False(wizard.IsDisposed)
+                   Assert.Equal({Dn("Dan Fox")}, Values("HART-SALES-JR-DST", "member"))
+                   Assert.Equal(3, Values("Bob Stone", "memberOf").Length)
+                   ' Bob is taken out of the directory before Finish: the error shows, and no success.
+                   FindButton(wizard, "< Back").PerformClick()
+                   wizard.tbJobCode.Text = "qa"
+                   FindButton(wizard, "Next >").PerformClick()
+                   Delete("Bob Stone")
+                   Seen.Clear()
+                   FindButton(wizard, "Finish").PerformClick()
+                   Assert.StartsWith("No group Memberships.: ", Seen(0))
+                   Assert.DoesNotContain(Seen, Function(m) m.EndsWith("Operation appears to have completed successfully"))
                End Sub)
     End Sub
 
