@@ -3,18 +3,21 @@
 ' LDAP_SERVER (host:port), localhost:389 when it is unset; the bind is anonymous, as the program passes no
 ' credentials.
 Friend Module LdapServer
+    Private _server As String
+    Private _conn As LdapConnection
 
+    ''' <summary>Runs work on a connection to the server. The connection stays open for the next call, as
+    ''' Disconnect aborts the connection's reader thread, which now and then brings Mono down.</summary>
     Function Run(Of T)(ByVal work As Func(Of LdapConnection, T)) As T
         Dim server As String = If(Environment.GetEnvironmentVariable("LDAP_SERVER"), "localhost:389")
-        Dim parts() As String = server.Split(":"c)
-        Dim conn As New LdapConnection()
-        Try
-            conn.Connect(parts(0), If(parts.Length > 1, CInt(parts(1)), 389))
-            conn.Bind(3, "", "")
-            Return work(conn)
-        Finally
-            conn.Disconnect()
-        End Try
+        If _conn Is Nothing OrElse server <> _server OrElse Not _conn.Connected Then
+            Dim parts() As String = server.Split(":"c)
+            _conn = New LdapConnection()
+            _conn.Connect(parts(0), If(parts.Length > 1, CInt(parts(1)), 389))
+            _conn.Bind(3, "", "")
+            _server = server
+        End If
+        Return work(_conn)
     End Function
 
     Function Search(ByVal baseDn As String, ByVal scope As Integer, ByVal filter As String, ByVal attrs() As String) As List(Of LdapEntry)

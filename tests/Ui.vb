@@ -11,6 +11,8 @@ Module Ui
     Private Failure As Exception
     Private SlapdPid As Integer
     Private SlapdData As String
+    Private Conn As LdapConnection
+    Private ConnServer As String
     ''' <summary>Caption and text of each message box that was answered, in order.</summary>
     Friend ReadOnly Seen As New List(Of String)
 
@@ -146,16 +148,10 @@ Module Ui
 
     ''' <summary>The directory as slapd holds it: the values of attr on the entry whose cn is given, read directly.</summary>
     Function Values(ByVal cn As String, ByVal attr As String) As String()
-        Dim conn As LdapConnection = Connect()
-        Try
-            Dim results = conn.Search("dc=corp,dc=example", LdapConnection.SCOPE_SUB, "(cn=" & cn & ")", New String() {attr}, False)
-            Dim entry As LdapEntry = results.next()
-            If attr.ToLower() = "dn" Then Return New String() {entry.DN.ToLower()}
-            Dim a = entry.getAttribute(attr)
-            Return If(a Is Nothing, New String() {}, a.StringValueArray.Select(Function(v) v.ToLower()).ToArray())
-        Finally
-            conn.Disconnect()
-        End Try
+        Dim entry As LdapEntry = Connect().Search("dc=corp,dc=example", LdapConnection.SCOPE_SUB, "(cn=" & cn & ")", New String() {attr}, False).next()
+        If attr.ToLower() = "dn" Then Return New String() {entry.DN.ToLower()}
+        Dim a = entry.getAttribute(attr)
+        Return If(a Is Nothing, New String() {}, a.StringValueArray.Select(Function(v) v.ToLower()).ToArray())
     End Function
 
     Function Dn(ByVal cn As String) As String
@@ -164,10 +160,7 @@ Module Ui
 
     ''' <summary>Deletes the entry whose cn is given, as another administrator may while the program lists it.</summary>
     Sub Delete(ByVal cn As String)
-        Dim target As String = Dn(cn)
-        Dim conn As LdapConnection = Connect()
-        conn.Delete(target)
-        conn.Disconnect()
+        Connect().Delete(Dn(cn))
     End Sub
 
     ''' <summary>Adds a group with one member under the given OU, as another administrator may.</summary>
@@ -176,16 +169,19 @@ Module Ui
         attrs.Add(New LdapAttribute("objectClass", "group"))
         attrs.Add(New LdapAttribute("cn", cn))
         attrs.Add(New LdapAttribute("member", member))
-        Dim conn As LdapConnection = Connect()
-        conn.Add(New LdapEntry("CN=" & cn & "," & ou, attrs))
-        conn.Disconnect()
+        Connect().Add(New LdapEntry("CN=" & cn & "," & ou, attrs))
     End Sub
 
+    ''' <summary>A connection to this test's slapd, kept open: Disconnect aborts a reader thread, which now and then
+    ''' brings Mono down.</summary>
     Private Function Connect() As LdapConnection
-        Dim conn As New LdapConnection()
-        Dim server() As String = Environment.GetEnvironmentVariable("LDAP_SERVER").Split(":"c)
-        conn.Connect(server(0), CInt(server(1)))
-        Return conn
+        Dim server As String = Environment.GetEnvironmentVariable("LDAP_SERVER")
+        If Conn Is Nothing OrElse server <> ConnServer OrElse Not Conn.Connected Then
+            Conn = New LdapConnection()
+            Conn.Connect(server.Split(":"c)(0), CInt(server.Split(":"c)(1)))
+            ConnServer = server
+        End If
+        Return Conn
     End Function
 
     Private Sub StartSlapd()
