@@ -46,13 +46,13 @@ Partial Class ATGM
         Me.btnShowJobRoles = New System.Windows.Forms.Button
         Me.lblNoOfMembers = New System.Windows.Forms.Label
         Me.cmUsers = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.TeztToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.TestToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.AddUsersToGroupsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.RemoveUsersFromGroupsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MoveUserToAnotherOUToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.CreateJobRoleToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.cmGroups = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.AddToJobRoleGrpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ThisGroupIsAMemberOfToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.GroupBox1.SuspendLayout()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContainer1.Panel1.SuspendLayout()
@@ -256,21 +256,21 @@ Partial Class ATGM
         '
         'cmUsers
         '
-        Me.cmUsers.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TeztToolStripMenuItem, Me.TestToolStripMenuItem, Me.MoveUserToAnotherOUToolStripMenuItem, Me.CreateJobRoleToolStripMenuItem})
+        Me.cmUsers.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddUsersToGroupsToolStripMenuItem, Me.RemoveUsersFromGroupsToolStripMenuItem, Me.MoveUserToAnotherOUToolStripMenuItem, Me.CreateJobRoleToolStripMenuItem})
         Me.cmUsers.Name = "ContextMenuStrip1"
         Me.cmUsers.Size = New System.Drawing.Size(235, 114)
         '
-        'TeztToolStripMenuItem
+        'AddUsersToGroupsToolStripMenuItem
         '
-        Me.TeztToolStripMenuItem.Name = "TeztToolStripMenuItem"
-        Me.TeztToolStripMenuItem.Size = New System.Drawing.Size(234, 22)
-        Me.TeztToolStripMenuItem.Text = "Add User(s) to Group(s)"
+        Me.AddUsersToGroupsToolStripMenuItem.Name = "AddUsersToGroupsToolStripMenuItem"
+        Me.AddUsersToGroupsToolStripMenuItem.Size = New System.Drawing.Size(234, 22)
+        Me.AddUsersToGroupsToolStripMenuItem.Text = "Add User(s) to Group(s)"
         '
-        'TestToolStripMenuItem
+        'RemoveUsersFromGroupsToolStripMenuItem
         '
-        Me.TestToolStripMenuItem.Name = "TestToolStripMenuItem"
-        Me.TestToolStripMenuItem.Size = New System.Drawing.Size(234, 22)
-        Me.TestToolStripMenuItem.Text = "Remove User(s) from Group(s)"
+        Me.RemoveUsersFromGroupsToolStripMenuItem.Name = "RemoveUsersFromGroupsToolStripMenuItem"
+        Me.RemoveUsersFromGroupsToolStripMenuItem.Size = New System.Drawing.Size(234, 22)
+        Me.RemoveUsersFromGroupsToolStripMenuItem.Text = "Remove User(s) from Group(s)"
         '
         'MoveUserToAnotherOUToolStripMenuItem
         '
@@ -286,7 +286,7 @@ Partial Class ATGM
         '
         'cmGroups
         '
-        Me.cmGroups.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddToJobRoleGrpToolStripMenuItem, Me.ToolStripMenuItem1})
+        Me.cmGroups.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddToJobRoleGrpToolStripMenuItem, Me.ThisGroupIsAMemberOfToolStripMenuItem})
         Me.cmGroups.Name = "cmGroups"
         Me.cmGroups.Size = New System.Drawing.Size(409, 48)
         '
@@ -296,11 +296,11 @@ Partial Class ATGM
         Me.AddToJobRoleGrpToolStripMenuItem.Size = New System.Drawing.Size(408, 22)
         Me.AddToJobRoleGrpToolStripMenuItem.Text = "Make TG a MemberOf(Add this group(s) to the Job Role Group)"
         '
-        'ToolStripMenuItem1
+        'ThisGroupIsAMemberOfToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(408, 22)
-        Me.ToolStripMenuItem1.Text = "This group is a member of"
+        Me.ThisGroupIsAMemberOfToolStripMenuItem.Name = "ThisGroupIsAMemberOfToolStripMenuItem"
+        Me.ThisGroupIsAMemberOfToolStripMenuItem.Size = New System.Drawing.Size(408, 22)
+        Me.ThisGroupIsAMemberOfToolStripMenuItem.Text = "This group is a member of"
         '
         'ATGM
         '
@@ -342,11 +342,11 @@ Partial Class ATGM
     Friend WithEvents lblNoOfMembers As System.Windows.Forms.Label
     Friend WithEvents chTotalMembers As System.Windows.Forms.ColumnHeader
     Friend WithEvents cmUsers As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TeztToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddUsersToGroupsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveUsersFromGroupsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmGroups As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents AddToJobRoleGrpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThisGroupIsAMemberOfToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MoveUserToAnotherOUToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents chUsersDN As System.Windows.Forms.ColumnHeader
     Friend WithEvents btnShowJobRoles As System.Windows.Forms.Button

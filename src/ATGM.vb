@@ -715,7 +715,7 @@ Public Class ATGM
     ''' <summary>
     ''' SubItems(4) of a group row is the group DN.
     ''' </summary>
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub ThisGroupIsAMemberOfToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ThisGroupIsAMemberOfToolStripMenuItem.Click
         If lvGroups.SelectedItems.Count = 0 Then Exit Sub
         strName = lvGroups.SelectedItems(0).Text
         strUsersDN = lvGroups.SelectedItems(0).SubItems(4).Text

@@ -41,12 +41,12 @@ Partial Class frmJRGWiz
         Me.lblDept = New System.Windows.Forms.Label
         Me.lblSite2 = New System.Windows.Forms.Label
         Me.tbSite = New System.Windows.Forms.TextBox
-        Me.blbSite = New System.Windows.Forms.Label
+        Me.lblSite = New System.Windows.Forms.Label
         Me.rtbCriteria = New System.Windows.Forms.RichTextBox
         Me.pageDepartment = New LogicNP.ShellObjects.WizardPage
         Me.gbTeamAndDept = New System.Windows.Forms.GroupBox
         Me.lblUsersTeam2 = New System.Windows.Forms.Label
-        Me.lblUSersDepartment2 = New System.Windows.Forms.Label
+        Me.lblUsersDepartment2 = New System.Windows.Forms.Label
         Me.tbUsersTeam = New System.Windows.Forms.TextBox
         Me.tbUsersDepartment = New System.Windows.Forms.TextBox
         Me.lblUsersTeam = New System.Windows.Forms.Label
@@ -150,7 +150,7 @@ Partial Class frmJRGWiz
         Me.gbBuildJRGname.Controls.Add(Me.lblDept)
         Me.gbBuildJRGname.Controls.Add(Me.lblSite2)
         Me.gbBuildJRGname.Controls.Add(Me.tbSite)
-        Me.gbBuildJRGname.Controls.Add(Me.blbSite)
+        Me.gbBuildJRGname.Controls.Add(Me.lblSite)
         Me.gbBuildJRGname.Location = New System.Drawing.Point(3, 225)
         Me.gbBuildJRGname.Name = "gbBuildJRGname"
         Me.gbBuildJRGname.Size = New System.Drawing.Size(771, 146)
@@ -245,14 +245,14 @@ Partial Class frmJRGWiz
         Me.tbSite.TabIndex = 15
         Me.tbSite.Text = "HART"
         '
-        'blbSite
+        'lblSite
         '
-        Me.blbSite.AutoSize = True
-        Me.blbSite.Location = New System.Drawing.Point(79, 22)
-        Me.blbSite.Name = "blbSite"
-        Me.blbSite.Size = New System.Drawing.Size(28, 13)
-        Me.blbSite.TabIndex = 14
-        Me.blbSite.Text = "Site:"
+        Me.lblSite.AutoSize = True
+        Me.lblSite.Location = New System.Drawing.Point(79, 22)
+        Me.lblSite.Name = "lblSite"
+        Me.lblSite.Size = New System.Drawing.Size(28, 13)
+        Me.lblSite.TabIndex = 14
+        Me.lblSite.Text = "Site:"
         '
         'rtbCriteria
         '
@@ -280,7 +280,7 @@ Partial Class frmJRGWiz
         'gbTeamAndDept
         '
         Me.gbTeamAndDept.Controls.Add(Me.lblUsersTeam2)
-        Me.gbTeamAndDept.Controls.Add(Me.lblUSersDepartment2)
+        Me.gbTeamAndDept.Controls.Add(Me.lblUsersDepartment2)
         Me.gbTeamAndDept.Controls.Add(Me.tbUsersTeam)
         Me.gbTeamAndDept.Controls.Add(Me.tbUsersDepartment)
         Me.gbTeamAndDept.Controls.Add(Me.lblUsersTeam)
@@ -301,14 +301,14 @@ Partial Class frmJRGWiz
         Me.lblUsersTeam2.TabIndex = 6
         Me.lblUsersTeam2.Text = "Populates the Job Title field of each user created with this group."
         '
-        'lblUSersDepartment2
+        'lblUsersDepartment2
         '
-        Me.lblUSersDepartment2.AutoSize = True
-        Me.lblUSersDepartment2.Location = New System.Drawing.Point(120, 199)
-        Me.lblUSersDepartment2.Name = "lblUSersDepartment2"
-        Me.lblUSersDepartment2.Size = New System.Drawing.Size(324, 13)
-        Me.lblUSersDepartment2.TabIndex = 5
-        Me.lblUSersDepartment2.Text = "Populates the Department field of each user created with this group"
+        Me.lblUsersDepartment2.AutoSize = True
+        Me.lblUsersDepartment2.Location = New System.Drawing.Point(120, 199)
+        Me.lblUsersDepartment2.Name = "lblUsersDepartment2"
+        Me.lblUsersDepartment2.Size = New System.Drawing.Size(324, 13)
+        Me.lblUsersDepartment2.TabIndex = 5
+        Me.lblUsersDepartment2.Text = "Populates the Department field of each user created with this group"
         '
         'tbUsersTeam
         '
@@ -394,7 +394,7 @@ Partial Class frmJRGWiz
     Friend WithEvents lblDept As System.Windows.Forms.Label
     Friend WithEvents lblSite2 As System.Windows.Forms.Label
     Friend WithEvents tbSite As System.Windows.Forms.TextBox
-    Friend WithEvents blbSite As System.Windows.Forms.Label
+    Friend WithEvents lblSite As System.Windows.Forms.Label
     Friend WithEvents gbTeamAndDept As System.Windows.Forms.GroupBox
     Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
     Friend WithEvents tbUsersTeam As System.Windows.Forms.TextBox
@@ -404,5 +404,5 @@ Partial Class frmJRGWiz
     Friend WithEvents lblJRGN As System.Windows.Forms.Label
     Friend WithEvents tbJRGN As System.Windows.Forms.TextBox
     Friend WithEvents lblUsersTeam2 As System.Windows.Forms.Label
-    Friend WithEvents lblUSersDepartment2 As System.Windows.Forms.Label
+    Friend WithEvents lblUsersDepartment2 As System.Windows.Forms.Label
 End Class
