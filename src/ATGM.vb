@@ -12,7 +12,7 @@ Public Class ATGM
     Dim newFormGroups As New List(Of frmMembersOf)
     Dim deTargetGroup As New DirectoryEntry
     Dim colr As Integer
-    Public strcolor() As Color = {Color.Blue, Color.Red, Color.Green, Color.DarkBlue, Color.DarkGreen, _
+    Public highlightColors() As Color = {Color.Blue, Color.Red, Color.Green, Color.DarkBlue, Color.DarkGreen, _
                                   Color.DarkViolet, Color.DeepPink, Color.Gold, Color.OrangeRed}
 
     Public Shared Function GetDEnt(ByVal strDomain As String) As DirectoryEntry
@@ -72,12 +72,12 @@ Public Class ATGM
             deTargetGroup = srSearchResults.FindOne.GetDirectoryEntry()
             ' Members enumerates the group's direct members as ADSI objects, and DirectoryEntry
             ' wraps each one.
-            Dim Ini As Object = srSearchResults.FindOne.GetDirectoryEntry.Invoke("Members")
-            Dim strINIType As Object = Nothing
+            Dim colMembers As Object = srSearchResults.FindOne.GetDirectoryEntry.Invoke("Members")
+            Dim strObjectType As Object = Nothing
             Dim deChild As New DirectoryEntry
             i = 0
             'write members to list box
-            For Each M As Object In Ini
+            For Each M As Object In colMembers
                 deChild = New DirectoryEntry(M)
                 'this is a member, add it as a subitem
                 newItem = lvMembers.Items.Add(deChild.Name.Remove(0, 3))
@@ -86,15 +86,15 @@ Public Class ATGM
                     ' objectClass is read by position, so any object with fewer than four classes
                     ' lands in the Catch and is labelled GROUP. This column is overwritten with
                     ' the memberOf count further down.
-                    strINIType = deChild.Properties("objectClass")(3).ToUpper
+                    strObjectType = deChild.Properties("objectClass")(3).ToUpper
                 Catch
-                    'during the deleted domain issue the object class collection errors, use strINItype = group to get past this
-                    strINIType = "GROUP"
+                    'during the deleted domain issue the object class collection errors, use strObjectType = group to get past this
+                    strObjectType = "GROUP"
                 End Try
 
                 ' Sub-item order is relied on elsewhere: index 4 must stay the member's LDAP path,
                 ' which later steps bind to.
-                newItem.SubItems.Add(strINIType.ToString)
+                newItem.SubItems.Add(strObjectType.ToString)
                 newItem.SubItems.Add(GetADProperty(deChild, "Description").ToString)
                 newItem.SubItems.Add(deChild.Parent.Path.ToString)
 
@@ -295,7 +295,7 @@ Public Class ATGM
 
             ' Column 3 held the group DN until now and is replaced by the direct member count.
             ' Column 4 keeps the DN for the menu item that reads SubItems(4).
-            lvGroups.Items(X).SubItems(3).Text = GetMemebrCount(lvGroups.Items(X).SubItems(3).Text)
+            lvGroups.Items(X).SubItems(3).Text = GetMemberCount(lvGroups.Items(X).SubItems(3).Text)
 
 
             ' Counts are left-padded so that text sorting matches numeric order. Total Members "7"
@@ -328,10 +328,10 @@ Public Class ATGM
     ''' <summary>
     ''' Expects a DN without the LDAP prefix; returns 0 on any failure.
     ''' </summary>
-    Private Function GetMemebrCount(ByVal de As String) As Integer
+    Private Function GetMemberCount(ByVal strDN As String) As Integer
 
         Try
-            Dim mstrGrp = "LDAP://" & de
+            Dim mstrGrp = "LDAP://" & strDN
             Dim mdeGrp = GetObject(mstrGrp)
             Return mdeGrp.Members.count
         Catch
@@ -552,7 +552,7 @@ Public Class ATGM
     ''' <summary>
     ''' A new column starts ascending; clicking the same column again toggles the direction.
     ''' </summary>
-    Private Sub lvGroups_ColumnClick1(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvGroups.ColumnClick
+    Private Sub lvGroups_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvGroups.ColumnClick
         If e.Column <> sortColumn Then
             sortColumn = e.Column
             lvGroups.Sorting = System.Windows.Forms.SortOrder.Ascending
@@ -628,8 +628,8 @@ Public Class ATGM
             MsgBox("You must select one, and only one, User to perform this acction")
 
         ElseIf Microsoft.VisualBasic.Left(tItemClicked, 1) = "M" Then
-            Dim mourDomain As New FormDomainTree
-            mourDomain.ShowDialog()
+            Dim domainTree As New FormDomainTree
+            domainTree.ShowDialog()
 
         Else
             MsgBox("You must select at least one User and one Group to perform this acction")
@@ -773,8 +773,8 @@ Public Class ATGM
 
                     If Check_If_Member_Of_AD_Group(sName, gName) Then
                         ' colr is not changed in this class, so the highlight colour is always
-                        ' strcolor(0), blue.
-                        lvGroups.Items(GRow).ForeColor = strcolor(colr)
+                        ' highlightColors(0), blue.
+                        lvGroups.Items(GRow).ForeColor = highlightColors(colr)
                         G.Font = New Font(lvGroups.Font, FontStyle.Bold)
 
                     End If
@@ -833,7 +833,7 @@ Public Class ATGM
                     mName = lvMembers.Items(MRow).Text.ToString
 
                     If Check_If_Member_Of_AD_Group(mName, gName) Then
-                        lvMembers.Items(MRow).ForeColor = strcolor(colr)
+                        lvMembers.Items(MRow).ForeColor = highlightColors(colr)
                         M.Font = New Font(lvGroups.Font, FontStyle.Bold)
 
                     End If

@@ -2,11 +2,11 @@ Imports System.DirectoryServices
 Public Class frmGroupMemberships
     Public Sub Populate_Groups()
         Me.Text = "Group Membership(s) of " & ATGM.strName
-        Dim d0 As String = Nothing
+        Dim strGroupName As String = Nothing
         Dim userData As New Collection()
         Dim nGroupsIndex As Integer
         Dim strGroupPathAndcn As String
-        Dim strDn As String
+        Dim idxEnd As String
         Dim nGroups As Integer
         Using objChildEntAD As DirectoryEntry = ATGM.GetDEnt(ATGM.strUsersDN)
             Using objADSearch As New DirectorySearcher(objChildEntAD)
@@ -20,7 +20,7 @@ Public Class frmGroupMemberships
                     Dim objSearchResult As SearchResult = objADSearch.FindOne()
                     nGroups = objSearchResult.Properties("memberOf").Count
                     Dim objDirEntGroup As New DirectoryEntry
-                    Dim strPathUpToStartofDn As String
+                    Dim idxStart As String
                     Dim strDescription As String = Nothing
                     For Each eachItem In lvGroupMemberships.Items
                         eachItem.Remove()
@@ -35,19 +35,19 @@ Public Class frmGroupMemberships
                         ' Takes the text between the first "=" and the first comma after index 0.
                         ' For example, "CN=Sales,OU=Groups" has "=" at 2 and "," at 8, so
                         ' Substring(3, 5) gives "Sales".
-                        strPathUpToStartofDn = strGroupPathAndcn.IndexOf("=", 1)
-                        strDn = strGroupPathAndcn.IndexOf(",", 1)
+                        idxStart = strGroupPathAndcn.IndexOf("=", 1)
+                        idxEnd = strGroupPathAndcn.IndexOf(",", 1)
                         ' An entry with no "=" ends the method, so no later groups are listed.
-                        If strPathUpToStartofDn = -1 Then
+                        If idxStart = -1 Then
                             Exit Sub
                         End If
-                        d0 = strGroupPathAndcn.Substring(strPathUpToStartofDn + 1, strDn - strPathUpToStartofDn - 1)
+                        strGroupName = strGroupPathAndcn.Substring(idxStart + 1, idxEnd - idxStart - 1)
                         ' Each group is bound by its full DN to read its description, so there is
                         ' one directory lookup per group.
                         objDirEntGroup = ATGM.GetDEnt(strGroupPathAndcn)
                         strDescription = ATGM.GetADProperty(objDirEntGroup, "description")
                         objDirEntGroup.Dispose()
-                        Dim item As ListViewItem = lvGroupMemberships.Items.Add(d0)
+                        Dim item As ListViewItem = lvGroupMemberships.Items.Add(strGroupName)
                         item.SubItems.Add(strDescription)
                     Next
                 Catch ex As Exception
@@ -70,7 +70,7 @@ Public Class frmGroupMemberships
     ''' The last sorted column is kept in ATGM.sortColumn. A new column starts ascending, and
     ''' clicking the same column again flips the order.
     ''' </summary>
-    Private Sub lvGroupMemberships_ColumnClick1(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvGroupMemberships.ColumnClick
+    Private Sub lvGroupMemberships_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvGroupMemberships.ColumnClick
         ' Determine whether the column is the same as the last column clicked.
         If e.Column <> ATGM.sortColumn Then
             ' Set the sort column to the new column.

@@ -11,19 +11,19 @@ Public Class frmJRGWiz
     Public strUserDN As String = ATGM.lvMembers.SelectedItems(0).SubItems(4).Text
 
     Private Sub pageWelcome_NextButtonClick(ByVal sender As Object, ByVal e As LogicNP.ShellObjects.WizardPageCancelEventArgs) Handles pageWelcome.NextButtonClick
-        Dim strTempA As String
-        Dim strTempb1 As String
-        Dim strTempB2 As String
+        Dim strDept As String
+        Dim strFromUsersAndGroups As String
+        Dim strAfterEquals As String
         tbJRGN.Enabled = True
 
         ' Set tbDept to the text between the first "=" after "Users & Groups" and the next comma.
         ' Example: "...Users & Groups,OU=SALES,DC=corp" becomes "sers & Groups,OU=SALES,DC=corp",
         ' then "SALES,DC=corp", then "SALES". Without a comma after the "=", Left gets -1 and
         ' throws. Setting tbDept fires tbDept_TextChanged, which rebuilds the group name.
-        strTempb1 = Strings.Right(strUsersParent, Len(strUsersParent) - InStr(strUsersParent, "Users & Groups"))
-        strTempB2 = Strings.Right(strTempb1, Len(strTempb1) - InStr(strTempb1, "="))
-        strTempA = Strings.Left(strTempB2, InStr(strTempB2, ",") - 1)
-        tbDept.Text = strTempA
+        strFromUsersAndGroups = Strings.Right(strUsersParent, Len(strUsersParent) - InStr(strUsersParent, "Users & Groups"))
+        strAfterEquals = Strings.Right(strFromUsersAndGroups, Len(strFromUsersAndGroups) - InStr(strFromUsersAndGroups, "="))
+        strDept = Strings.Left(strAfterEquals, InStr(strAfterEquals, ",") - 1)
+        tbDept.Text = strDept
         pageGroupName.NextButtonEnabled = LogicNP.ShellObjects.AutoBoolean.[False]
     End Sub
 
@@ -95,9 +95,9 @@ Public Class frmJRGWiz
                     ' Declares
                     Dim intNoOfGroups As Integer
                     Dim Res As SearchResult = Nothing
-                    Dim strString As String
+                    Dim strGroupDN As String
                     Dim k As Integer
-                    Dim strNewString As String
+                    Dim strGroupName As String
 
                     ' The searcher is rooted at the user, so FindOne returns the user's own entry.
                     ' A Nothing result makes Res.Properties throw NullReferenceException, which
@@ -136,15 +136,15 @@ Public Class frmJRGWiz
 
                                 ' the search pulls back the distinguished name
                                 '   so strip out the "CN=" at the front
-                                strString = CStr(Res.Properties("memberOf").Item(k))
+                                strGroupDN = CStr(Res.Properties("memberOf").Item(k))
 
                                 ' removes everything from the first comma (Left of the LDAP path)
                                 '   returning a  Common Name
-                                strNewString = Replace(Strings.Left(strString, InStr(strString, ",") - 1), "CN=", "")
+                                strGroupName = Replace(Strings.Left(strGroupDN, InStr(strGroupDN, ",") - 1), "CN=", "")
                                 ' From "CN=Sales Team,OU=Groups,DC=corp" this passes "Sales Team".
                                 ' The new group is added first, then the user is removed.
-                                ATGM.AddUserToGroup(newgroup, strNewString, "add")
-                                ATGM.AddUserToGroup(deUser, strNewString, "Remove")
+                                ATGM.AddUserToGroup(newgroup, strGroupName, "add")
+                                ATGM.AddUserToGroup(deUser, strGroupName, "Remove")
                             Next
                         End Using
                         MsgBox("Operation appears to have completed successfully")
