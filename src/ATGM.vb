@@ -37,7 +37,7 @@ Public Class ATGM
 
     Public Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
 
-        Hourglass("True")
+        Hourglass(True)
 
         ' -1 matches no column, so the next column click starts ascending.
         sortColumn = -1
@@ -73,7 +73,7 @@ Public Class ATGM
             ' Members enumerates the group's direct members as ADSI objects, and DirectoryEntry
             ' wraps each one.
             Dim colMembers As Object = srSearchResults.FindOne.GetDirectoryEntry.Invoke("Members")
-            Dim strObjectType As Object = Nothing
+            Dim strObjectType As String = Nothing
             Dim deChild As New DirectoryEntry
             i = 0
             'write members to list box
@@ -94,13 +94,13 @@ Public Class ATGM
 
                 ' Sub-item order is relied on elsewhere: index 4 must stay the member's LDAP path,
                 ' which later steps bind to.
-                newItem.SubItems.Add(strObjectType.ToString)
-                newItem.SubItems.Add(GetADProperty(deChild, "Description").ToString)
-                newItem.SubItems.Add(deChild.Parent.Path.ToString)
+                newItem.SubItems.Add(strObjectType)
+                newItem.SubItems.Add(GetADProperty(deChild, "Description"))
+                newItem.SubItems.Add(deChild.Parent.Path)
 
-                newItem.SubItems.Add(deChild.Path.ToString)
-                newItem.SubItems.Add(GetADProperty(deChild, "Department").ToString)
-                newItem.SubItems.Add(GetADProperty(deChild, "title").ToString)
+                newItem.SubItems.Add(deChild.Path)
+                newItem.SubItems.Add(GetADProperty(deChild, "Department"))
+                newItem.SubItems.Add(GetADProperty(deChild, "title"))
                 AddMembers += 1
             Next
 
@@ -156,8 +156,8 @@ Public Class ATGM
                         strGroup = mUserGroupProps.Properties("memberOf")(i)
                         ' Takes the text between the first "=" and the first ",". For example,
                         ' "CN=Sales,OU=Staff,DC=x" gives idxStart 2, idxEnd 8 and "Sales".
-                        Dim idxStart As String = strGroup.IndexOf("=", 1)
-                        Dim idxEnd As String = strGroup.IndexOf(",", 1)
+                        Dim idxStart As Integer = strGroup.IndexOf("=", 1)
+                        Dim idxEnd As Integer = strGroup.IndexOf(",", 1)
                         ' A DN without "=" ends the whole handler, not just this entry.
                         If idxStart = -1 Then Exit Sub
                         Dim NewStr As String = strGroup.Substring(idxStart + 1, idxEnd - idxStart - 1)
@@ -186,8 +186,7 @@ Public Class ATGM
 
                         End If
 
-                        ' A Boolean set to Nothing is False, so this tests for no existing row.
-                        If rRecord = Nothing Then
+                        If Not rRecord Then
                             Dim LvGrp As ListViewItem = lvGroups.Items.Add(strGroupName)
 
                             ' Checks whether the target group itself is a direct member of this
@@ -196,18 +195,16 @@ Public Class ATGM
 
                                 ' Users are members of this group both directly and through the target group
 
-                                Dim ALResp As String = MessageBox.Show("There are users in the Target Group " & tbGroupName.Text.ToUpper & _
+                                Dim ALResp As DialogResult = MessageBox.Show("There are users in the Target Group " & tbGroupName.Text.ToUpper & _
                                                                        vbCr & "that are members of " & strGroupName & "." & vbCr & vbCr & _
                                                                        "Membership in this group is redundant since they're" & vbCr & "already members via the " & _
                                                                        tbGroupName.Text.ToUpper & " group." & vbCr & vbCr & _
                                                                        "Do you wish to remove them from " & strGroupName.ToUpper & "?", "Already members through nesting.", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                                ' The answer is held as its number; DialogResult Yes and No equal
-                                ' vbYes and vbNo, 6 and 7.
                                 Select Case ALResp
                                     ' Removes every listed member directly from this group; they
                                     ' keep membership through the nested target group. Members who
                                     ' were never in it go through AddUserToGroup's error handling.
-                                    Case vbYes 'remove from current groups
+                                    Case DialogResult.Yes 'remove from current groups
                                         Dim mMembers As Int32 = 0
                                         Dim deAdMembers As New DirectoryEntry
                                         For Each row2 As Object In lvMembers.Items
@@ -218,9 +215,9 @@ Public Class ATGM
 
                                         Next
 
-                                    Case vbNo 'remove the target group from the selected group
+                                    Case DialogResult.No 'remove the target group from the selected group
 
-                                        Dim ADResp As String = MessageBox.Show("Then do you want me to remove " & tbGroupName.Text.ToUpper & _
+                                        Dim ADResp As DialogResult = MessageBox.Show("Then do you want me to remove " & tbGroupName.Text.ToUpper & _
                                                                                vbCr & " From " & strGroupName.ToUpper & "." & vbCr & vbCr & _
                                                                                "Any users from " & tbGroupName.Text.ToUpper & " that aren't in " & _
                                                                                strGroupName.ToUpper & " will be added to it to preserve membership.", _
@@ -232,14 +229,14 @@ Public Class ATGM
                                             ' added afterwards, so until the loop finishes,
                                             ' members of the target group have no membership in
                                             ' this group at all.
-                                            Case vbYes
+                                            Case DialogResult.Yes
 
                                                 Dim deMembers As DirectoryEntry = GetDEnt(strDomain)
 
                                                 Using srDESearcher As New DirectorySearcher(deMembers)
                                                     srDESearcher.Filter = "(&(objectClass=group)(cn=" & EscapeLdapFilter(tbGroupName.Text) & "))"
                                                     Dim srDESearchResult As SearchResult = srDESearcher.FindOne
-                                                    Using deMGMembers As New DirectoryEntry(srDESearchResult.Path.ToString)
+                                                    Using deMGMembers As New DirectoryEntry(srDESearchResult.Path)
                                                         AddUserToGroup(deMGMembers, strGroupName, "Remove")
 
                                                         Dim mMembers As Int32 = 0
@@ -258,7 +255,7 @@ Public Class ATGM
                                                 deMembers.Dispose()
 
 
-                                            Case vbNo
+                                            Case DialogResult.No
                                                 LvGrp.Font = New Font(LvGrp.Font, FontStyle.Bold)
 
                                         End Select
@@ -274,11 +271,11 @@ Public Class ATGM
                             LvGrp.SubItems.Add("1")
                             LvGrp.SubItems.Add(strGroupDN) 'distinquishedName subitem
                             LvGrp.SubItems.Add(itemDN)
-                            rRecord = Nothing
+                            rRecord = False
 
                         End If
 
-                        rRecord = Nothing
+                        rRecord = False
 
                     Next
 
@@ -376,9 +373,9 @@ Public Class ATGM
 
     ''' <summary>
     ''' Action is the ADSI group method name, "Add" or "Remove", and is given the member's ADsPath.
-    ''' Returns "True" on success and "False" otherwise.
+    ''' Returns True on success and False otherwise.
     ''' </summary>
-    Public Function AddUserToGroup(ByVal deObject As DirectoryEntry, ByVal GroupName As String, ByVal Action As String) As String
+    Public Function AddUserToGroup(ByVal deObject As DirectoryEntry, ByVal GroupName As String, ByVal Action As String) As Boolean
         ' This function is used to add or remove membership
         'to or from an Active Directory Group.
         Dim strMsg As String = Nothing
@@ -393,12 +390,12 @@ Public Class ATGM
                 ' outside the Try, so it reaches the caller.
                 Dim srDESearchResult As SearchResult = srDESearcher.FindOne
 
-                Using deGroup As New DirectoryEntry(srDESearchResult.Path.ToString)
+                Using deGroup As New DirectoryEntry(srDESearchResult.Path)
 
                     Try
                         deGroup.Invoke(Action, _
-                                       deObject.Path.ToString)
-                        Return "True"
+                                       deObject.Path)
+                        Return True
 
                     Catch exError As Exception
 
@@ -433,7 +430,7 @@ Public Class ATGM
                             End If
 
                         End Try
-                        Return "False"
+                        Return False
 
                     End Try
 
@@ -476,12 +473,12 @@ Public Class ATGM
             ElseIf (intType And 4) Then
                 strGType = "Local"
 
-            ElseIf (intType And 8) Then
+            ElseIf (intType And ActiveDs.ADS_GROUP_TYPE_ENUM.ADS_GROUP_TYPE_UNIVERSAL_GROUP) Then
                 strGType = "Universal"
 
             End If 'Else Error - no or incorrect property bit set.
 
-            If (intType And &H80000000) Then
+            If (intType And ActiveDs.ADS_GROUP_TYPE_ENUM.ADS_GROUP_TYPE_SECURITY_ENABLED) Then
                 ' Use and with mask. Because each mask does not overlap
                 'with another, many will never be returned and there
                 'is no fear of a different combination meaning
@@ -501,8 +498,7 @@ Public Class ATGM
 
     Private Sub lvMembers_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvMembers.MouseClick
 
-        Dim rtClick As String = e.Button.ToString
-        If rtClick = "Right" Then
+        If e.Button = MouseButtons.Right Then
 
             cmUsers.Show(Me.lvMembers, New Point(e.X, e.Y))
 
@@ -512,8 +508,7 @@ Public Class ATGM
 
     Private Sub lvGroups_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvGroups.MouseClick
 
-        Dim rtClick As String = e.Button.ToString
-        If rtClick = "Right" Then
+        If e.Button = MouseButtons.Right Then
 
             cmGroups.Show(Me.lvGroups, New Point(e.X, e.Y))
         End If
@@ -766,10 +761,10 @@ Public Class ATGM
             ' A click off any item leaves s as Nothing; the exception is swallowed and nothing is
             ' highlighted.
             Try
-                Dim sName As String = s.SubItems(0).Text.ToString
+                Dim sName As String = s.SubItems(0).Text
                 Dim gName As String = Nothing
                 For Each G In lvGroups.Items
-                    gName = lvGroups.Items(GRow).Text.ToString
+                    gName = lvGroups.Items(GRow).Text
 
                     If Check_If_Member_Of_AD_Group(sName, gName) Then
                         ' colr is not changed in this class, so the highlight colour is always
@@ -827,10 +822,10 @@ Public Class ATGM
             s = Me.lvGroups.GetItemAt(pt.X, pt.Y)
 
             Try
-                Dim gName As String = s.SubItems(0).Text.ToString
+                Dim gName As String = s.SubItems(0).Text
                 Dim mName As String = Nothing
                 For Each M In lvMembers.Items
-                    mName = lvMembers.Items(MRow).Text.ToString
+                    mName = lvMembers.Items(MRow).Text
 
                     If Check_If_Member_Of_AD_Group(mName, gName) Then
                         lvMembers.Items(MRow).ForeColor = highlightColors(colr)

@@ -6,11 +6,11 @@ Public Class frmGroupMemberships
         Dim userData As New Collection()
         Dim nGroupsIndex As Integer
         Dim strGroupPathAndcn As String
-        Dim idxEnd As String
+        Dim idxEnd As Integer
         Dim nGroups As Integer
         Using objChildEntAD As DirectoryEntry = ATGM.GetDEnt(ATGM.strUsersDN)
             Using objADSearch As New DirectorySearcher(objChildEntAD)
-                objADSearch.Filter = String.Format("(|(objectCategory=person)(objectCategory=group))")
+                objADSearch.Filter = "(|(objectCategory=person)(objectCategory=group))"
                 objADSearch.PropertiesToLoad.Add("memberOf")
                 objADSearch.Sort.Direction = SortDirection.Ascending
                 objADSearch.Sort.PropertyName = "cn"
@@ -20,7 +20,7 @@ Public Class frmGroupMemberships
                     Dim objSearchResult As SearchResult = objADSearch.FindOne()
                     nGroups = objSearchResult.Properties("memberOf").Count
                     Dim objDirEntGroup As New DirectoryEntry
-                    Dim idxStart As String
+                    Dim idxStart As Integer
                     Dim strDescription As String = Nothing
                     For Each eachItem In lvGroupMemberships.Items
                         eachItem.Remove()
@@ -56,7 +56,7 @@ Public Class frmGroupMemberships
                     If (ex.GetType() Is GetType(NullReferenceException)) Then
                         MessageBox.Show(ATGM.strName & " isn't a member of any groups at this time.", "No groups listed", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
-                        MessageBox.Show(ex.Message.ToString(), "No group Memberships.", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(ex.Message, "No group Memberships.", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 End Try
             End Using

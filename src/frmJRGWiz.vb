@@ -108,7 +108,7 @@ Public Class frmJRGWiz
 
                             ' adds the filter to search for anything where objectCategory equals "person" or "group"
                             '  (note: many different objects can be children of organisationalUnits in AD)
-                            ds.Filter = String.Format("(|(objectCategory=person)(objectCategory=group))")
+                            ds.Filter = "(|(objectCategory=person)(objectCategory=group))"
 
                             ' effectively tells the directorySearcher what attributes on each object to bring back in
                             ds.PropertiesToLoad.Add("memberOf")
@@ -132,7 +132,7 @@ Public Class frmJRGWiz
                             End If
 
                             ' use a loop to go through each group
-                            For k = 0 To intNoOfGroups - 1 Step +1
+                            For k = 0 To intNoOfGroups - 1
 
                                 ' the search pulls back the distinguished name
                                 '   so strip out the "CN=" at the front
@@ -153,7 +153,7 @@ Public Class frmJRGWiz
                         If ex.GetType Is GetType(System.NullReferenceException) AndAlso Res Is Nothing Then
                             MessageBox.Show(ATGM.strName & " isn't a member of any groups at this time.", "No groups listed", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
-                            MessageBox.Show(ex.Message.ToString(), "No group Memberships.", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(ex.Message, "No group Memberships.", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
                     End Try
 
