@@ -74,7 +74,7 @@ Public Class ATGM
             ' wraps each one.
             Dim colMembers As Object = srSearchResults.FindOne.GetDirectoryEntry.Invoke("Members")
             Dim strObjectType As String = Nothing
-            Dim deChild As New DirectoryEntry
+            Dim deChild As DirectoryEntry
             i = 0
             'write members to list box
             For Each M As Object In colMembers
@@ -118,12 +118,9 @@ Public Class ATGM
 
         Me.lblNoOfMembers.Text = "There are " & AddMembers & " objects in this group."
         Dim gIndex As Int32 = 0
-        Dim itemCheck2 As String
         For Each row As Object In lvMembers.Items
 
-            itemCheck2 = lvMembers.Items(gIndex).Text 'get membership
             Dim strGroup As String = Nothing
-            Dim colGroupMembership As New Collection
 
             ' SubItems(4) is the member's full LDAP path; GetDEnt removes the prefix and adds it
             ' back.
@@ -147,10 +144,8 @@ Public Class ATGM
                     ' This replaces the type text written above; the column header reads Total
                     ' Groups.
                     lvMembers.Items(gIndex).SubItems(1).Text = mMemberCount
-                    Dim deGroup As New DirectoryEntry
+                    Dim deGroup As DirectoryEntry
                     Dim strGroupName As String = Nothing
-                    Dim strGroupDN As String = Nothing
-                    Dim strGroupNameFiller As String = itemCheck2
 
                     For i = 0 To mMemberCount - 1
                         strGroup = mUserGroupProps.Properties("memberOf")(i)
@@ -160,13 +155,10 @@ Public Class ATGM
                         Dim idxEnd As Integer = strGroup.IndexOf(",", 1)
                         ' A DN without "=" ends the whole handler, not just this entry.
                         If idxStart = -1 Then Exit Sub
-                        Dim NewStr As String = strGroup.Substring(idxStart + 1, idxEnd - idxStart - 1)
+                        strGroupName = strGroup.Substring(idxStart + 1, idxEnd - idxStart - 1)
                         deGroup = GetDEnt(strGroup)
                         Dim itemDescription = GetADProperty(deGroup, "description")
                         deGroup.Dispose()
-                        Dim itemDN As String = strGroup
-                        strGroupName = NewStr
-                        strGroupDN = itemDN
 
                         ' From the second member on, an existing row with the same name is counted
                         ' up instead of a new row being added. Rows are matched by cn, so
@@ -206,7 +198,7 @@ Public Class ATGM
                                     ' were never in it go through AddUserToGroup's error handling.
                                     Case DialogResult.Yes 'remove from current groups
                                         Dim mMembers As Int32 = 0
-                                        Dim deAdMembers As New DirectoryEntry
+                                        Dim deAdMembers As DirectoryEntry
                                         For Each row2 As Object In lvMembers.Items
                                             deAdMembers = GetDEnt(lvMembers.Items(mMembers).SubItems(4).Text)
                                             AddUserToGroup(deAdMembers, strGroupName, "Remove")
@@ -240,7 +232,7 @@ Public Class ATGM
                                                         AddUserToGroup(deMGMembers, strGroupName, "Remove")
 
                                                         Dim mMembers As Int32 = 0
-                                                        Dim deAdMembers As New DirectoryEntry
+                                                        Dim deAdMembers As DirectoryEntry
                                                         For Each row2 As Object In lvMembers.Items
                                                             deAdMembers = GetDEnt(lvMembers.Items(mMembers).SubItems(4).Text)
                                                             AddUserToGroup(deAdMembers, strGroupName, "Add")
@@ -269,8 +261,8 @@ Public Class ATGM
                             LvGrp.SubItems.Add(itemDescription)
 
                             LvGrp.SubItems.Add("1")
-                            LvGrp.SubItems.Add(strGroupDN) 'distinquishedName subitem
-                            LvGrp.SubItems.Add(itemDN)
+                            LvGrp.SubItems.Add(strGroup) 'distinquishedName subitem
+                            LvGrp.SubItems.Add(strGroup)
                             rRecord = False
 
                         End If
@@ -537,7 +529,6 @@ Public Class ATGM
         Dim s As ListViewItem
         s = Me.lvGroups.GetItemAt(pt.X, pt.Y)
         strGName = s.Text
-        Dim strGDesc As String = s.SubItems(1).Text
         newFormGroups.Add(New frmMembersOf)
         newFormGroups(GWC).Show()
         GWC += 1
@@ -640,17 +631,17 @@ Public Class ATGM
     Sub MoveObj(ByVal objectLocation As String, ByVal newLocation As String)
         ' A quick way to move an AD object to one of your specified OU's
 
-        Dim deLocation As New DirectoryEntry
-        Dim deTempDes As New DirectoryEntry
-        Dim strDN As String
+        Dim deLocation As DirectoryEntry
+        Dim deTempDes As DirectoryEntry
+        Dim strRelativeName As String
         deLocation = GetDEnt(objectLocation)
         deTempDes = GetDEnt(newLocation)
 
         'Get the relative name from deLocation
-        strDN = deLocation.Name
+        strRelativeName = deLocation.Name
 
         'Then add it to the newLocation by using the MoveTo method
-        deLocation.MoveTo(deTempDes, strDN)
+        deLocation.MoveTo(deTempDes, strRelativeName)
 
         deTempDes.Close()
         deLocation.Close()

@@ -1,6 +1,5 @@
 Imports Cjwdev.ActiveDirectory
 Public Class FormDomainTree
-    Dim HasExpanded As Boolean = False
     Private Sub frmDomainTree_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         AdTreeView1.LoadDirectoryObjectsAsync("LDAP://dc=corp,DC=example")

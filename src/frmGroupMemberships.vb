@@ -3,7 +3,6 @@ Public Class frmGroupMemberships
     Public Sub Populate_Groups()
         Me.Text = "Group Membership(s) of " & ATGM.strName
         Dim strGroupName As String = Nothing
-        Dim userData As New Collection()
         Dim nGroupsIndex As Integer
         Dim strGroupPathAndcn As String
         Dim idxEnd As Integer
@@ -19,7 +18,7 @@ Public Class frmGroupMemberships
                     ' groups of that one entry.
                     Dim objSearchResult As SearchResult = objADSearch.FindOne()
                     nGroups = objSearchResult.Properties("memberOf").Count
-                    Dim objDirEntGroup As New DirectoryEntry
+                    Dim objDirEntGroup As DirectoryEntry
                     Dim idxStart As Integer
                     Dim strDescription As String = Nothing
                     For Each eachItem In lvGroupMemberships.Items

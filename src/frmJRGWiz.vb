@@ -36,18 +36,15 @@ Public Class frmJRGWiz
     ''' "HART-SALES-JR-DST". The same expression is in all three handlers and must stay identical.
     ''' </summary>
     Private Sub tbSite_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbSite.TextChanged
-        Dim strTemp As String = tbSite.Text
         'Re-Calcualte the Job Role Group name
         tbJRGN.Text = tbSite.Text.ToUpper() & "-" & tbDept.Text.ToUpper() & "-JR-" & tbJobCode.Text.ToUpper()
     End Sub
 
     Private Sub tbDept_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbDept.TextChanged
-        Dim strTemp As String = tbDept.Text
         tbJRGN.Text = tbSite.Text.ToUpper() & "-" & tbDept.Text.ToUpper() & "-JR-" & tbJobCode.Text.ToUpper()
     End Sub
 
     Private Sub tbJobCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbJobCode.TextChanged
-        Dim strTemp As String = tbJobCode.Text
         tbJRGN.Text = tbSite.Text.ToUpper() & "-" & tbDept.Text.ToUpper() & "-JR-" & tbJobCode.Text.ToUpper()
         pageGroupName.NextButtonEnabled = If(tbJobCode.Text = "", LogicNP.ShellObjects.AutoBoolean.[False], LogicNP.ShellObjects.AutoBoolean.[True])
     End Sub
@@ -90,7 +87,6 @@ Public Class frmJRGWiz
             '   add them to the new group object and remove the user from them
 
             Using newgroup As New DirectoryEntry(Replace(strOU, "LDAP://", "LDAP://CN=" & tbJRGN.Text & ","))
-                Dim addGroup As New Collection
                 Using deUser As New DirectoryEntry(strUserDN)
                     ' Declares
                     Dim intNoOfGroups As Integer
