@@ -46,7 +46,7 @@ Partial Class frmJRGWiz
         Me.pageDepartment = New LogicNP.ShellObjects.WizardPage
         Me.gbTeamAndDept = New System.Windows.Forms.GroupBox
         Me.lblUsersTeam2 = New System.Windows.Forms.Label
-        Me.lblUsersDepartment2 = New System.Windows.Forms.Label
+        Me.lblUSersDepartment2 = New System.Windows.Forms.Label
         Me.tbUsersTeam = New System.Windows.Forms.TextBox
         Me.tbUsersDepartment = New System.Windows.Forms.TextBox
         Me.lblUsersTeam = New System.Windows.Forms.Label
@@ -280,7 +280,7 @@ Partial Class frmJRGWiz
         'gbTeamAndDept
         '
         Me.gbTeamAndDept.Controls.Add(Me.lblUsersTeam2)
-        Me.gbTeamAndDept.Controls.Add(Me.lblUsersDepartment2)
+        Me.gbTeamAndDept.Controls.Add(Me.lblUSersDepartment2)
         Me.gbTeamAndDept.Controls.Add(Me.tbUsersTeam)
         Me.gbTeamAndDept.Controls.Add(Me.tbUsersDepartment)
         Me.gbTeamAndDept.Controls.Add(Me.lblUsersTeam)
@@ -301,14 +301,14 @@ Partial Class frmJRGWiz
         Me.lblUsersTeam2.TabIndex = 6
         Me.lblUsersTeam2.Text = "Populates the Job Title field of each user created with this group."
         '
-        'lblUsersDepartment2
+        'lblUSersDepartment2
         '
-        Me.lblUsersDepartment2.AutoSize = True
-        Me.lblUsersDepartment2.Location = New System.Drawing.Point(120, 199)
-        Me.lblUsersDepartment2.Name = "lblUsersDepartment2"
-        Me.lblUsersDepartment2.Size = New System.Drawing.Size(324, 13)
-        Me.lblUsersDepartment2.TabIndex = 5
-        Me.lblUsersDepartment2.Text = "Populates the Department field of each user created with this group"
+        Me.lblUSersDepartment2.AutoSize = True
+        Me.lblUSersDepartment2.Location = New System.Drawing.Point(120, 199)
+        Me.lblUSersDepartment2.Name = "lblUSersDepartment2"
+        Me.lblUSersDepartment2.Size = New System.Drawing.Size(324, 13)
+        Me.lblUSersDepartment2.TabIndex = 5
+        Me.lblUSersDepartment2.Text = "Populates the Department field of each user created with this group"
         '
         'tbUsersTeam
         '
@@ -404,5 +404,5 @@ Partial Class frmJRGWiz
     Friend WithEvents lblJRGN As System.Windows.Forms.Label
     Friend WithEvents tbJRGN As System.Windows.Forms.TextBox
     Friend WithEvents lblUsersTeam2 As System.Windows.Forms.Label
-    Friend WithEvents lblUsersDepartment2 As System.Windows.Forms.Label
+    Friend WithEvents lblUSersDepartment2 As System.Windows.Forms.Label
 End Class
