@@ -11,8 +11,6 @@ Module Ui
     Private Failure As Exception
     Private SlapdPid As Integer
     Private SlapdData As String
-    Private Conn As LdapConnection
-    Private ConnServer As String
     ''' <summary>Caption and text of each message box that was answered, in order.</summary>
     Friend ReadOnly Seen As New List(Of String)
 
@@ -146,9 +144,10 @@ Module Ui
         Return Application.OpenForms.OfType(Of T)().Single()
     End Function
 
-    ''' <summary>The directory as slapd holds it: the values of attr on the entry whose cn is given, read directly.</summary>
+    ''' <summary>The directory as slapd holds it: the values of attr on the entry whose cn is given, read directly over
+    ''' the stand-in's connection.</summary>
     Function Values(ByVal cn As String, ByVal attr As String) As String()
-        Dim entry As LdapEntry = Connect().Search("dc=corp,dc=example", LdapConnection.SCOPE_SUB, "(cn=" & cn & ")", New String() {attr}, False).next()
+        Dim entry As LdapEntry = LdapServer.Search("dc=corp,dc=example", LdapConnection.SCOPE_SUB, "(cn=" & cn & ")", New String() {attr})(0)
         If attr.ToLower() = "dn" Then Return New String() {entry.DN.ToLower()}
         Dim a = entry.getAttribute(attr)
         Return If(a Is Nothing, New String() {}, a.StringValueArray.Select(Function(v) v.ToLower()).ToArray())
@@ -160,7 +159,10 @@ Module Ui
 
     ''' <summary>Deletes the entry whose cn is given, as another administrator may while the program lists it.</summary>
     Sub Delete(ByVal cn As String)
-        Connect().Delete(Dn(cn))
+        LdapServer.Run(Function(conn)
+                           conn.Delete(Dn(cn))
+                           Return True
+                       End Function)
     End Sub
 
     ''' <summary>Adds a group with one member under the given OU, as another administrator may.</summary>
@@ -169,20 +171,11 @@ Module Ui
         attrs.Add(New LdapAttribute("objectClass", "group"))
         attrs.Add(New LdapAttribute("cn", cn))
         attrs.Add(New LdapAttribute("member", member))
-        Connect().Add(New LdapEntry("CN=" & cn & "," & ou, attrs))
+        LdapServer.Run(Function(conn)
+                           conn.Add(New LdapEntry("CN=" & cn & "," & ou, attrs))
+                           Return True
+                       End Function)
     End Sub
-
-    ''' <summary>A connection to this test's slapd, kept open: Disconnect aborts a reader thread, which now and then
-    ''' brings Mono down.</summary>
-    Private Function Connect() As LdapConnection
-        Dim server As String = Environment.GetEnvironmentVariable("LDAP_SERVER")
-        If Conn Is Nothing OrElse server <> ConnServer OrElse Not Conn.Connected Then
-            Conn = New LdapConnection()
-            Conn.Connect(server.Split(":"c)(0), CInt(server.Split(":"c)(1)))
-            ConnServer = server
-        End If
-        Return Conn
-    End Function
 
     Private Sub StartSlapd()
         StopSlapd()
